@@ -292,7 +292,7 @@ Partial Public Class Form1
         ' The name must match the embedded resource exactly; a fresh bitmap here gives an empty
         ' bar.
         STREAM_GENERAL = ASM_GENERAL.GetManifestResourceStream("EasyLoan.pb02.gif")
-        objProgressBarBitmap = New Bitmap(STREAM_GENERAL)
+        objProgressBarBitmap = New Bitmap(New Bitmap(STREAM_GENERAL))
         objProgressBar = Graphics.FromImage(objProgressBarBitmap)
         picProgressBar.Image = objProgressBarBitmap
         fraProgressBar.Visible = True

@@ -99,7 +99,7 @@ Partial Public Class Form1
             ' Despite its name, this counts days since install. It is clamped to 0–7, and a
             ' negative value (the clock set before the install date) also counts as 7, so the
             ' trial ends.
-            Dim iDaysRemaining As Integer = DateDiff(DateInterval.Day, sDateDB, sTemp)
+            Dim iDaysRemaining As Integer = DateDiff(DateInterval.Day, CDate(sDateDB), CDate(sTemp))
             If iDaysRemaining > 7 Then
                 iDaysRemaining = 7
             End If

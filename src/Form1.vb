@@ -366,8 +366,8 @@ Partial Public Class Form1
     ''' DllNotFoundException there on desktop Windows. The Integer return holds the 32-bit window
     ''' handle, and 0 means no matching window was found.
     ''' </summary>
-    Declare Function FindWindow Lib "coredll.dll" (ByVal className As String, _
-        ByVal WindowsName As String) As Integer
+    Declare Function FindWindow Lib "coredll.dll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal className As String, _
+        <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal WindowsName As String) As Integer
 
     ''' <summary>
     ''' Binds to coredll.dll the same way as FindWindow. Pass it a handle that FindWindow returned;
