@@ -392,7 +392,7 @@ Leave_Draw_Scale_0:
     Sub Draw_Bar3(ByVal iY As Integer, ByVal iYH As Integer, ByVal iXS As Integer, ByVal strLabel As String, ByVal intLabel As Integer)
         'Receives the y origin, the bar height and the X position for the bar.
 
-        objDisplay_GraphObject.FillRectangle(GraphBrushMedium, iXS, iY + 1, 6, iYH) 'Fill the bar
+        objDisplay_GraphObject.FillRectangle(GraphBrushMedium, iXS, Math.Min(iY + 1, iY + 1 + iYH), 6, Math.Abs(iYH)) 'Fill the bar
 
         objDisplay_GraphObject.DrawLine(GraphPenGray, iXS + 3, 154, iXS + 3, 157)
 
