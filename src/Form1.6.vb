@@ -720,10 +720,12 @@ Leave:
             cmd7()
         End If
 
-        ' Unlike the other keys, this one is not gated by Is_Keypad_Allowed, so it responds even
-        ' when the selected field is disabled.
         If (e.X >= 173 And e.X <= 191) And (e.Y >= 167 And e.Y <= 185) Then
-            'Memory store
+            Is_Keypad_Allowed()
+            If flgCanKeypadBePressed = False Then
+                GoTo Leave
+            End If
+
             PlaySound.ClickItem()
 
             cmd8()
