@@ -1,5 +1,3 @@
-Imports System.Data.SqlServerCe
-
 Public Class StartTests
     Private Shared Function OwnerRows() As List(Of String())
         Dim rows As New List(Of String())
