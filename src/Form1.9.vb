@@ -130,8 +130,7 @@ Partial Public Class Form1
 
                 dblPayment = strLblPAYMENT
 
-                dblTerm = NPer(-dblRate, dblPayment, dblAmount)
-                dblTerm = -dblTerm
+                dblTerm = NPer(dblRate, -dblPayment, dblAmount)
                 ' A fractional term is cut down to whole months and the payment recomputed for
                 ' that term, so it rises slightly; for example 30.4 months becomes 30. flgAdjusted
                 ' makes GO report this once the progress bar is closed.

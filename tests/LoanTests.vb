@@ -70,10 +70,10 @@ Public Class LoanTests
         Assert.Equal("86.07", Labels(form)(3))
         form.Close()
 
-        For Each solve() As String In {({Nothing, "6", "12", "100", "1,161.89"}), ({"1000", Nothing, "12", "90", "14.45"})}
+        For Each solve() As String In {({Nothing, "6", "12", "100", "1,161.89"}), ({"1000", Nothing, "12", "90", "14.45"}), ({"1000", "12", Nothing, "20", "69"})}
             form = Started()
             Loan(form, solve(0), solve(1), solve(2), solve(3))
-            PressGo(form)
+            Messages(Sub() PressGo(form))
             Assert.Contains(solve(4), Labels(form))
             form.Close()
         Next
