@@ -94,6 +94,16 @@ Public Class LoanTests
         Assert.StartsWith("Invalid data.: ", said(0))
         Assert.Equal({"AMOUNT", "RATE", "TERM", "PAYMENT"}, Labels(form))
         form.Close()
+
+        ' A payment below the monthly interest has no term; the last loan's term is not reused.
+        form = Solved()
+        PressNew(form)
+        Loan(form, "1000", "12", Nothing, "5")
+        said = Messages(Sub() PressGo(form))
+        Assert.Single(said)
+        Assert.StartsWith("Invalid data.: ", said(0))
+        Assert.Equal({"AMOUNT", "RATE", "TERM", "PAYMENT"}, Labels(form))
+        form.Close()
     End Sub
 
     <Fact>
