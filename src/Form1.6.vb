@@ -470,8 +470,8 @@ Leave_Draw_Scale_0:
         'bars = 8        iNOM
         'gaps = 7        iNOM - 1
 
-        'iG is the gap between bars
-        iG = (195) / (iNOM - 1)
+        'iG is the gap between bars; a single bar has no gap and stands in the middle
+        iG = (195) / Math.Max(iNOM - 1, 1)
 
         'iSG is the space between the beginning of the frame and the first bar
         iSG = (10) + ((232 - 12) - (iG * (iNOM - 1))) / 2 'Left delimiter

@@ -129,6 +129,14 @@ Public Class LoanTests
             Assert.True(Count(form.picGraph.Image, Interest, bar) > 0, "interest bar of month " & month + 1)
         Next
         form.Close()
+
+        ' A loan of one month draws its one pair of bars.
+        form = Started()
+        Loan(form, "1000", "6", "1", Nothing)
+        PressGo(form)
+        Dim onlyBar As New Rectangle(CInt(Field(form, "iSG")), 0, 6, 180)
+        Assert.True(Count(form.picGraph.Image, Capital, onlyBar) > 0 And Count(form.picGraph.Image, Interest, onlyBar) > 0)
+        form.Close()
     End Sub
 
     <Fact>
