@@ -275,9 +275,9 @@ Partial Public Class Form1
 		End If
 	End Function
 	Private Function ReFormatDateCharacters(ByVal strDate As String)
-		' This runs before the split, so " 3/ 7/95" becomes "03/07/95". A space never acts as a
-		' separator.
-		strDate = Replace(strDate, " ", "0")
+		' This runs before the split, so " 3/ 7/95 " becomes "03/07/95": trailing spaces are
+		' dropped, and a space never acts as a separator.
+		strDate = Replace(RTrim(strDate), " ", "0")
 		strDate = Replace(strDate, "'", "/")
 		strDate = Replace(strDate, ".", "/")
 		strDate = Replace(strDate, "-", "/")
