@@ -305,6 +305,8 @@ Partial Public Class Form1
     Private Sub CloPB()
 
         Me.fraProgressBar.Visible = False
+        Me.objProgressBar.Dispose()
+        Me.objProgressBarBitmap.Dispose()
         Me.objProgressBarBitmap = Nothing
 
     End Sub
