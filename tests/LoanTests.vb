@@ -87,23 +87,18 @@ Public Class LoanTests
 
     <Fact>
     Public Sub GoWithAnImpossibleValueSaysInvalidDataAndStartsANewLoan()
-        Dim form As Form1 = Started()
-        Loan(form, "1000", "6", "0", Nothing)
-        Dim said As List(Of String) = Messages(Sub() PressGo(form))
-        Assert.Single(said)
-        Assert.StartsWith("Invalid data.: ", said(0))
-        Assert.Equal({"AMOUNT", "RATE", "TERM", "PAYMENT"}, Labels(form))
-        form.Close()
-
-        ' A payment below the monthly interest has no term; the last loan's term is not reused.
-        form = Solved()
-        PressNew(form)
-        Loan(form, "1000", "12", Nothing, "5")
-        said = Messages(Sub() PressGo(form))
-        Assert.Single(said)
-        Assert.StartsWith("Invalid data.: ", said(0))
-        Assert.Equal({"AMOUNT", "RATE", "TERM", "PAYMENT"}, Labels(form))
-        form.Close()
+        ' A term of 0, and a payment below the monthly interest, which has no term: the last
+        ' loan's values are not reused.
+        For Each values() As String In {({"1000", "6", "0", Nothing}), ({"1000", "12", Nothing, "5"})}
+            Dim form As Form1 = Solved()
+            PressNew(form)
+            Loan(form, values)
+            Dim said As List(Of String) = Messages(Sub() PressGo(form))
+            Assert.Single(said)
+            Assert.StartsWith("Invalid data.: ", said(0))
+            Assert.Equal({"AMOUNT", "RATE", "TERM", "PAYMENT"}, Labels(form))
+            form.Close()
+        Next
     End Sub
 
     <Fact>
