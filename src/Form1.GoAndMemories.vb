@@ -49,7 +49,7 @@ Partial Public Class Form1
         lstAmort.Columns.Add("RInterest", 70, HorizontalAlignment.Left)
 
         ' Initialisation
-        Dim intVariable As Object
+        Dim intMonth As Object
         Dim dPT0 As Double
         Dim dPT1 As Double
         Dim dPT2 As Double
@@ -303,9 +303,9 @@ Partial Public Class Form1
                 End With
         End Select
 
-        For intVariable = 1 To CInt(dblTerm)
+        For intMonth = 1 To CInt(dblTerm)
             ' Output.
-            strData(0) = intVariable
+            strData(0) = intMonth
             strData(1) = FormatNumber((dblPayment), 2)
             dblSPayment = dblSPayment + dblPayment
             strData(4) = FormatNumber(dblSPayment, 2)
@@ -319,7 +319,7 @@ Partial Public Class Form1
 
             ' Capital part of this month's payment; the interest part is the payment less this.
             ' Month one of the example loan splits into 94.19 capital and 5.81 interest.
-            dPT = PPmt(dblRate, intVariable, dblTerm, -dblAmount)
+            dPT = PPmt(dblRate, intMonth, dblTerm, -dblAmount)
             dPT0 = dPT
             strData(2) = FormatNumber(dPT0, 2)
             PlV(intPlot, 1) = dPT
@@ -368,7 +368,7 @@ Partial Public Class Form1
                 Case 6
                     lstMemory7.Items.Add(New ListViewItem(strData))
             End Select
-        Next intVariable
+        Next intMonth
         IPB(9)
 
         IPB(10)

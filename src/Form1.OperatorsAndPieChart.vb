@@ -313,7 +313,7 @@ Partial Public Class Form1
 
     Private Sub Draw_Pie_Chart2() ' FORPIECHART2 - FOR LOAN AMORTIZATION CYCLE FUNCTIONALITY
 
-        Dim bnFlgHasCAPorDEBPF As Boolean
+        Dim flgNothingToDisplay As Boolean
 
         ' Ellipse centre (116, 51) with radii 114 across and 50 down; the start angle dPSF begins
         ' at 0.
@@ -340,13 +340,13 @@ Partial Public Class Form1
         'Check for values of greater than zero - if all pie value elements are zero then we need to display the
         'default 'nothing to display' pie chart graphic
 
-        bnFlgHasCAPorDEBPF = True
+        flgNothingToDisplay = True
         ' Only positive amounts count; if none is positive the flag stays True and the grey
         ' placeholder chart is drawn.
         For intD = 0 To 1 Step 1
             If PiePV(intD, 1) > 0 Then
                 dblOTotal = dblOTotal + PiePV(intD, 1)
-                bnFlgHasCAPorDEBPF = False
+                flgNothingToDisplay = False
             End If
         Next
 
@@ -394,7 +394,7 @@ Partial Public Class Form1
             i4 = i4 + 1
         End If
 
-        If bnFlgHasCAPorDEBPF = True Then 'Check to see if we need to draw default 'nothing to display' pie chart graphic
+        If flgNothingToDisplay = True Then 'Check to see if we need to draw default 'nothing to display' pie chart graphic
 
             Draw_Pie_NothingToDisplay2()
 

@@ -122,7 +122,7 @@ Partial Public Class Form1
     Dim dDB4MS As String
     Dim dblProg As Double
     Dim intScaleY As Integer
-    Dim STREAM_generaloneyScale As String
+    Dim strMoneyScale As String
     Dim dblRCapital As Double
     Dim dblRInterest As Double
     Dim iY0I As Integer
