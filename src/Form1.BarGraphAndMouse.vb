@@ -329,9 +329,9 @@ Partial Public Class Form1
                 'Red indicates a negative
 
                 If iSC < 0 Then
-                    objDisplay_GraphObject.DrawString(CStr(iSC * -1), GeneralFont7, RedBrush, 3, CInt(intScaleY) - 1)
+                    objDisplay_GraphObject.DrawString(CStr(iSC * -1), GeneralFont7, RedBrush, 3, intScaleY - 1)
                 Else
-                    objDisplay_GraphObject.DrawString(CStr(iSC), GeneralFont7, BlackBrush, 3, CInt(intScaleY) - 1)
+                    objDisplay_GraphObject.DrawString(CStr(iSC), GeneralFont7, BlackBrush, 3, intScaleY - 1)
                 End If
 
             End If

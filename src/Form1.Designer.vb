@@ -358,7 +358,7 @@ Partial Public Class Form1
     ''' </summary>
     Public Shared Sub Main()
         ' Look for an existing instance of the application.
-        Dim hwnd As Integer = FindWindow(Nothing, "EasyLoan".ToCharArray)
+        Dim hwnd As Integer = FindWindow(Nothing, "EasyLoan")
         ' A zero handle means no window carries that title, so a new form is run; any other value
         ' is an existing window, which is raised instead and this process ends.
         If hwnd <> 0 Then

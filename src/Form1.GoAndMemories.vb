@@ -163,7 +163,7 @@ Partial Public Class Form1
         IPB(3)
 
         '   Check the values and parameters are reasonable, and that none failed to convert or solve
-        If CBool(Err.Number <> 0 Or dblAmount < 0 Or dblRate < 0 Or dblPayment <= 0 Or dblTerm < 1) Then
+        If Err.Number <> 0 Or dblAmount < 0 Or dblRate < 0 Or dblPayment <= 0 Or dblTerm < 1 Then
             CloPB()
             flgLblAmountEnabled = False
             flgLblRateEnabled = False

@@ -315,20 +315,20 @@ Partial Public Class Form1
 
         Select Case intSelected
             Case 0 'AMOUNT
-                txtAmount.Text = CStr(txtPayment2.Text)
+                txtAmount.Text = txtPayment2.Text
                 strLblAmount = txtPayment2.Text
 
             Case 1 'RATE
-                txtAmount.Text = CStr(txtPayment2.Text)
+                txtAmount.Text = txtPayment2.Text
                 strLblRate = txtPayment2.Text
 
             Case 2 'TERM
-                txtAmount.Text = CStr(txtPayment2.Text)
+                txtAmount.Text = txtPayment2.Text
                 ' The term is kept with no decimal places, e.g. "36.00" becomes "36".
                 strLblTerm = FormatNumber(txtPayment2.Text, 0, TriState.True, TriState.False, TriState.False)
 
             Case 3 'PAYMENT
-                txtAmount.Text = CStr(txtPayment2.Text)
+                txtAmount.Text = txtPayment2.Text
                 strLblPAYMENT = txtPayment2.Text
         End Select
 
