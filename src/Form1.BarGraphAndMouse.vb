@@ -3,14 +3,6 @@ Imports System.Data.SqlServerCe
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'SQL CE
-
-    'Chart 2
-
-    'GRAPH TO DISPLAY LOAN BALANCE OVER THE TERM OF THE Loan
-
-    'GRAPHICS OBJECTS
-
     ''' <summary>
     ''' fraRegister and fraMemory are not hidden here.
     ''' </summary>

@@ -8,23 +8,6 @@ Imports vb = Microsoft.VisualBasic
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
-#Region " Private Declarations "
-
-
-    ' Loan/Savings Variables.
-
-    '					Second Main Sub Routine Variables
-
-
-    ' Loan Variables
-
-
-#End Region
-
 #Region " Second Main Subroutine "
 
 
