@@ -38,7 +38,7 @@ Partial Public Class Form1
                 lstMemory6.Visible = False
                 lstMemory7.Visible = False
 
-                ' All lists are hidden first so one left visible by an earlier recommendations
+                ' All lists are hidden first so one left visible by an earlier amortization
                 ' view cannot cover the image. The snapshot is drawn unscaled at the top-left
                 ' corner.
                 objDisplay_MEMORYObject.DrawImage(objDisplayBitmap_ParamsMemoryObject(0), 0, 0)
@@ -48,7 +48,7 @@ Partial Public Class Form1
 
             Case 1
 
-                ' Recommendations
+                ' Amortization table
 
                 ' Reset every component
                 lstMemory1.Visible = True
@@ -137,7 +137,7 @@ Partial Public Class Form1
 
             Case 1
 
-                ' Recommendations
+                ' Amortization table
 
                 ' Reset every component
                 lstMemory1.Visible = False
@@ -220,7 +220,7 @@ Partial Public Class Form1
 
             Case 1
 
-                ' Recommendations
+                ' Amortization table
 
                 ' Reset every component
                 lstMemory1.Visible = False
@@ -304,7 +304,7 @@ Partial Public Class Form1
 
             Case 1
 
-                ' Recommendations
+                ' Amortization table
 
                 ' Reset every component
                 lstMemory1.Visible = False
@@ -387,7 +387,7 @@ Partial Public Class Form1
 
             Case 1
 
-                ' Recommendations
+                ' Amortization table
 
                 ' Reset every component
                 lstMemory1.Visible = False
@@ -470,7 +470,7 @@ Partial Public Class Form1
 
             Case 1
 
-                ' Recommendations
+                ' Amortization table
 
                 ' Reset every component
                 lstMemory1.Visible = False
@@ -556,7 +556,7 @@ Partial Public Class Form1
 
             Case 1
 
-                ' Recommendations
+                ' Amortization table
 
                 ' Reset every component
                 lstMemory1.Visible = False
